@@ -1017,7 +1017,7 @@ Namespace ASP
                 "                    });" & vbCrLf &
                 "                }" & vbCrLf &
                 "            });" & vbCrLf & vbCrLf &
-                "            function eliminasi(msg) {" & vbCrLf & vbCrLf &
+                "            function eliminasi(msg) { var mensaje = msg.d;" & vbCrLf & vbCrLf &
                 "                if (mensaje.substring(0, 5) == ""ERROR"") {" & vbCrLf &
                 "                    mensajeadvertencia(mensaje);" & vbCrLf &
                 "                }" & vbCrLf &
@@ -1741,7 +1741,7 @@ Namespace ASP
                 "                        </article>" & vbCrLf & vbCrLf &
                 vbTab & vbTab & "<article id=""divpaciente"" class=""module width_full"" >" & vbCrLf &
                 vbTab & vbTab & vbTab & "<header><h3>PACIENTES</h3></header>" & vbCrLf &
-                vbTab & vbTab & vbTab & vbTab & "<div class=""module_content"" style=""height:300px;"" >" & vbCrLf & vbCrLf &
+                vbTab & vbTab & vbTab & vbTab & "<form id=""formulario"" class=""module_content"" style=""height:300px;"" >" & vbCrLf & vbCrLf &
                 "                <!-- PRIMER DIV -->" & vbCrLf &
                 vbTab & vbTab & vbTab & vbTab & vbTab & "<div style=""width:48%;float:left"">" & vbCrLf &
                 "                        " & vbCrLf &
@@ -1831,7 +1831,7 @@ Namespace ASP
                 "                </div>" & vbCrLf &
                 "                <!--FIN SEGUNDO DIV-->" & vbCrLf & vbCrLf &
                 "                        " & vbCrLf &
-                "                        </div>" & vbCrLf &
+                "                        </form>" & vbCrLf &
                 vbTab & vbTab & vbTab & "<footer>" & vbCrLf &
                 vbTab & vbTab & vbTab & vbTab & vbTab & "<div class=""submit_linkizquierda"">" & vbCrLf &
                 vbTab & vbTab & vbTab & vbTab & vbTab & "<input type=""button"" id=""btnguardar"" class=""youtube"" value=""Guardar""/>" & vbCrLf &
