@@ -450,7 +450,7 @@ Namespace ASP
                 "                    }" & vbCrLf &
                 "                    var idmedicina = document.getElementById('tdidmedicina' + n);" & vbCrLf &
                 "                    if (!$(idmedicina).text()) {" & vbCrLf &
-                "                        console.log(""sin datos"");" & vbCrLf &
+                "                        console.log(""sin datos""); n++;" & vbCrLf &
                 "                    }" & vbCrLf &
                 "                    else {" & vbCrLf &
                 "                        numeromedicamentos++;" & vbCrLf &

@@ -50,3 +50,34 @@ INSERT INTO profesion (nombre) VALUES ('Abogado'), ('Agricultor'), ('Albañil'),
     ('Secretaria'), ('Ama de casa');
 INSERT INTO doctor VALUES (1, 'Dra. Ana Morales'), (2, 'Dr. Luis Herrera');
 INSERT INTO empresa VALUES (1, 'Clínica Demo');
+
+-- Consultation catalogues. The page shows a treatment's or medicine's name and sends it back as
+-- its id, so names are unique.
+CREATE TABLE sintoma (idsintoma INTEGER PRIMARY KEY, nombre TEXT NOT NULL);
+CREATE TABLE tratamiento (idtratamiento INTEGER PRIMARY KEY, nombre TEXT NOT NULL UNIQUE);
+CREATE TABLE medicina (idmedicina INTEGER PRIMARY KEY, nombre TEXT NOT NULL UNIQUE, existencia INTEGER NOT NULL CHECK (existencia >= 0));
+
+-- The lines of a prescription (a consulta with fechareceta); cantidad is what was dispensed.
+CREATE TABLE recetasintoma (
+    idconsulta INTEGER NOT NULL REFERENCES consulta ON DELETE CASCADE,
+    idsintoma INTEGER NOT NULL REFERENCES sintoma,
+    observaciones TEXT
+);
+CREATE TABLE recetatratamiento (
+    idconsulta INTEGER NOT NULL REFERENCES consulta ON DELETE CASCADE,
+    idtratamiento INTEGER NOT NULL REFERENCES tratamiento,
+    observaciones TEXT
+);
+CREATE TABLE recetamedicina (
+    idconsulta INTEGER NOT NULL REFERENCES consulta ON DELETE CASCADE,
+    idmedicina INTEGER NOT NULL REFERENCES medicina,
+    observaciones TEXT,
+    cantidad INTEGER
+);
+
+INSERT INTO sintoma (nombre) VALUES ('Fiebre'), ('Tos'), ('Dolor de cabeza'), ('Dolor de garganta'),
+    ('Náuseas'), ('Mareo'), ('Dolor abdominal'), ('Congestión nasal');
+INSERT INTO tratamiento (nombre) VALUES ('Reposo en cama'), ('Dieta blanda'), ('Hidratación oral'),
+    ('Compresas frías'), ('Nebulizaciones'), ('Curación de herida');
+INSERT INTO medicina (nombre, existencia) VALUES ('Acetaminofén 500 mg', 100), ('Amoxicilina 500 mg', 50),
+    ('Ibuprofeno 400 mg', 80), ('Loratadina 10 mg', 30), ('Omeprazol 20 mg', 40), ('Salbutamol inhalador', 0);
