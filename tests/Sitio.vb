@@ -20,7 +20,7 @@ Public Class Sitio
         puerto = CType(escucha.LocalEndpoint, IPEndPoint).Port
         escucha.Stop()
         servidor = Process.Start(New ProcessStartInfo("bash", "-c ""mkdir " & copia & " && cp -r src/. " & copia &
-            " && rm -rf " & copia & "/App_Data/*.db " & copia & "/App_Data/fotos " & copia & "/privado/documentos" &
+            " && rm -rf " & copia & "/App_Data/*.db " & copia & "/App_Data/fotos " & copia & "/privado/documentos " & copia & "/privado/fotos" &
             " && exec bash site.sh serve " & copia & " " & puerto & """") With {
                 .WorkingDirectory = Raiz, .UseShellExecute = False, .RedirectStandardOutput = True})
         For intento = 1 To 120
