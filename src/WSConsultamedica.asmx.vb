@@ -36,6 +36,13 @@ Public Class WSConsultamedica
         Return html.Append("</table>").ToString()
     End Function
 
+    ''' <summary>The opening of a prescription or dispensing document: patient, date and return date.</summary>
+    Private Shared Function Encabezado(ByVal datos As Dictionary(Of String, Object), ByVal proximaconsulta As String) As String
+        Return "<p>Paciente: " & HttpUtility.HtmlEncode(datos("Codigo") & " " & datos("Nombre")) &
+            "<br/>Fecha: " & Date.Now.ToString("dd/MM/yyyy HH:mm", CultureInfo.InvariantCulture) &
+            "<br/>Próxima consulta: " & Date.ParseExact(proximaconsulta, "yyyyMMdd", CultureInfo.InvariantCulture).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "</p>"
+    End Function
+
     Private Shared Function Paciente(ByVal bd As BaseDatos, ByVal idpaciente As Object) As Dictionary(Of String, Object)
         Dim filas = bd.Consultar("SELECT p.idpaciente AS Codigo, p.nombre || ' ' || p.apellido AS Nombre, strftime('%d/%m/%Y', p.fechanacimiento) AS " &
                                  """Fecha de nacimiento"", p.edad AS Edad, p.genero AS Genero, p.estado AS ""Estado civil"", n.nombre AS Nacionalidad, " &
@@ -101,8 +108,7 @@ Public Class WSConsultamedica
                     Next
                 Next
                 Dim url = Documento("receta-" & idconsulta & ".html", "Receta " & idconsulta,
-                    "<p>Paciente: " & HttpUtility.HtmlEncode(datos("Codigo") & " " & datos("Nombre")) & "<br/>Fecha: " & Date.Now.ToString("dd/MM/yyyy HH:mm") &
-                    "<br/>Próxima consulta: " & Date.ParseExact(Varproximaconsulta, "yyyyMMdd", CultureInfo.InvariantCulture).ToString("dd/MM/yyyy") & "</p>" &
+                    Encabezado(datos, Varproximaconsulta) &
                     "<h3>Síntomas</h3>" & Tabla(bd.Consultar("SELECT s.nombre, r.observaciones FROM recetasintoma r JOIN sintoma s USING (idsintoma) WHERE r.idconsulta = @p0", idconsulta), "Síntoma", "Observaciones") &
                     "<h3>Tratamientos</h3>" & Tabla(bd.Consultar("SELECT t.nombre, r.observaciones FROM recetatratamiento r JOIN tratamiento t USING (idtratamiento) WHERE r.idconsulta = @p0", idconsulta), "Tratamiento", "Observaciones") &
                     "<h3>Medicamentos</h3>" & Tabla(bd.Consultar("SELECT m.nombre, r.observaciones FROM recetamedicina r JOIN medicina m USING (idmedicina) WHERE r.idconsulta = @p0", idconsulta), "Medicamento", "Observaciones"))
@@ -161,8 +167,7 @@ Public Class WSConsultamedica
                     End If
                 Next
                 Dim url = Documento("despacho-" & idreceta & ".html", "Despacho de la receta " & idreceta,
-                    "<p>Paciente: " & HttpUtility.HtmlEncode(datos("Codigo") & " " & datos("Nombre")) & "<br/>Fecha: " & Date.Now.ToString("dd/MM/yyyy HH:mm") &
-                    "<br/>Próxima consulta: " & Date.ParseExact(Varproximaconsulta, "yyyyMMdd", CultureInfo.InvariantCulture).ToString("dd/MM/yyyy") & "</p>" &
+                    Encabezado(datos, Varproximaconsulta) &
                     Tabla(bd.Consultar("SELECT m.nombre, r.cantidad, m.existencia FROM recetamedicina r JOIN medicina m USING (idmedicina) WHERE r.idconsulta = @p0", idreceta),
                           "Medicamento", "Cantidad despachada", "Existencia"))
                 transaccion.Commit()
