@@ -41,7 +41,7 @@ Public Class BaseDatos
     ''' <summary>The rows of a query, each a column-name-to-value map (ready to be sent as JSON).</summary>
     Public Function Consultar(ByVal sql As String, ByVal ParamArray valores() As Object) As List(Of Dictionary(Of String, Object))
         Dim filas As New List(Of Dictionary(Of String, Object))
-        Using lector = Comando(sql, valores).ExecuteReader()
+        Using c = Comando(sql, valores), lector = c.ExecuteReader()
             While lector.Read()
                 Dim fila As New Dictionary(Of String, Object)
                 For i = 0 To lector.FieldCount - 1
