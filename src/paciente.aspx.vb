@@ -444,7 +444,7 @@ Namespace ASP
                 "                    var existencia = document.getElementById('tdexistencia' + n);" & vbCrLf &
                 "                    /*ESTA FUNCION ES PARA DETERMINAR SI SE ESTA VENDIENDO MAS DE LO QUE SE POSEE EN EXISTENCIA*/" & vbCrLf &
                 "                    if (existencia.innerHTML > 0) {" & vbCrLf &
-                "                        if (cantidad.value > existencia.innerHTML) {" & vbCrLf &
+                "                        if (cantidad.value > +existencia.innerHTML) {" & vbCrLf &
                 "                            numerodeerrores++;" & vbCrLf &
                 "                        }" & vbCrLf &
                 "                    }" & vbCrLf &
