@@ -85,6 +85,40 @@ Public Class ConsultaTests
         Assert.Equal(1, CType(Llamar("DespacharRecetas", "{}"), Object()).Count(Function(r) r("idpaciente") = id))
     End Sub
 
+    ''' <summary>
+    ''' "Despachar" through the page's script in Chromium: a quantity above stock is refused before
+    ''' anything is sent; 6 of ~50 and 9 of ~80, which a text comparison would refuse, are dispensed.
+    ''' </summary>
+    <Fact>
+    Public Sub Despachar_EnLaPagina_CantidadesEnExistenciaPasanYLaQueLaSuperaNo()
+        Dim id = PacienteConCita("Navegador")
+        Recetar(id)
+        Dim antes = {Existencia("Amoxicilina"), Existencia("Ibuprofeno")}
+        Dim opciones As New Chrome.ChromeOptions() With {.BinaryLocation = "/usr/bin/chromium"}
+        opciones.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
+        Using navegador As New Chrome.ChromeDriver(Chrome.ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), opciones)
+            navegador.Manage().Timeouts().ImplicitWait = TimeSpan.FromSeconds(15)
+            navegador.Navigate().GoToUrl(sitio.Url("/privado/paciente.aspx"))
+            navegador.FindElement(By.Id("mostrardespacho")).Click()
+            navegador.FindElement(By.XPath("//div[@id='" & id & "|" & Receta(id) & "']")).Click()
+            Dim cantidades = {navegador.FindElement(By.Id("txtcantidad2")), navegador.FindElement(By.Id("txtcantidad3"))}
+            cantidades(0).Clear()
+            cantidades(0).SendKeys("500")
+            navegador.FindElement(By.Id("btnguardarreceta")).Click()
+            navegador.FindElement(By.XPath("//*[text()='Existe por lo menos una cantidad de medicina para despachar invalida']"))
+            Assert.Equal(antes, {Existencia("Amoxicilina"), Existencia("Ibuprofeno")})
+            For Each cantidad In cantidades
+                cantidad.Clear()
+            Next
+            cantidades(0).SendKeys("6")
+            cantidades(1).SendKeys("9")
+            navegador.FindElement(By.Id("btnguardarreceta")).Click()
+            navegador.SwitchTo().Frame(navegador.FindElement(By.ClassName("fancybox-iframe")))
+            Assert.Contains("Despacho de la receta", navegador.FindElement(By.TagName("h2")).Text)
+            Assert.Equal({antes(0) - 6, antes(1) - 9}, {Existencia("Amoxicilina"), Existencia("Ibuprofeno")})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Recetar_SinCitaOConTratamientoDesconocidoSeRechaza()
         Dim id = PacienteConCita("Tratamientodesconocido")
