@@ -31,6 +31,11 @@ Public Class ConsultaTests
         Return CType(Llamar("ConsultaTratamiento", "{ 'busqueda': '" & medicina & "','opcion': 2 }"), Object()).Single()("existencia")
     End Function
 
+    ''' <summary>The stock of the two medicines that Recetar prescribes.</summary>
+    Private Function Existencias() As Integer()
+        Return {Existencia("Amoxicilina"), Existencia("Ibuprofeno")}
+    End Function
+
     Private Function Receta(ByVal idpaciente As Integer) As Integer
         Return CType(Llamar("DespacharRecetas", "{}"), Object()).Single(Function(r) r("idpaciente") = idpaciente)("idconsulta")
     End Function
@@ -79,9 +84,9 @@ Public Class ConsultaTests
     Public Sub Despachar_MasQueLaExistenciaSeRechazaSinTocarNada()
         Dim id = PacienteConCita("Sinexistencia")
         Recetar(id)
-        Dim antes = {Existencia("Amoxicilina"), Existencia("Ibuprofeno")}
+        Dim antes = Existencias()
         Assert.StartsWith("ERROR", Despachar(id, Receta(id), (antes(0) + 1).ToString()))
-        Assert.Equal(antes, {Existencia("Amoxicilina"), Existencia("Ibuprofeno")})
+        Assert.Equal(antes, Existencias())
         Assert.Equal(1, CType(Llamar("DespacharRecetas", "{}"), Object()).Count(Function(r) r("idpaciente") = id))
     End Sub
 
@@ -93,7 +98,7 @@ Public Class ConsultaTests
     Public Sub Despachar_EnLaPagina_CantidadesEnExistenciaPasanYLaQueLaSuperaNo()
         Dim id = PacienteConCita("Navegador")
         Recetar(id)
-        Dim antes = {Existencia("Amoxicilina"), Existencia("Ibuprofeno")}
+        Dim antes = Existencias()
         Dim opciones As New Chrome.ChromeOptions() With {.BinaryLocation = "/usr/bin/chromium"}
         opciones.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
         Using navegador As New Chrome.ChromeDriver(Chrome.ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), opciones)
@@ -106,7 +111,7 @@ Public Class ConsultaTests
             cantidades(0).SendKeys("500")
             navegador.FindElement(By.Id("btnguardarreceta")).Click()
             navegador.FindElement(By.XPath("//*[text()='Existe por lo menos una cantidad de medicina para despachar invalida']"))
-            Assert.Equal(antes, {Existencia("Amoxicilina"), Existencia("Ibuprofeno")})
+            Assert.Equal(antes, Existencias())
             For Each cantidad In cantidades
                 cantidad.Clear()
             Next
@@ -115,7 +120,7 @@ Public Class ConsultaTests
             navegador.FindElement(By.Id("btnguardarreceta")).Click()
             navegador.SwitchTo().Frame(navegador.FindElement(By.ClassName("fancybox-iframe")))
             Assert.Contains("Despacho de la receta", navegador.FindElement(By.TagName("h2")).Text)
-            Assert.Equal({antes(0) - 6, antes(1) - 9}, {Existencia("Amoxicilina"), Existencia("Ibuprofeno")})
+            Assert.Equal({antes(0) - 6, antes(1) - 9}, Existencias())
         End Using
     End Sub
 
