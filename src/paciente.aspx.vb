@@ -601,7 +601,7 @@ Namespace ASP
                 "            function guardarecetano(msg) {" & vbCrLf &
                 "                mensajeerror(msg.responseText);" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
-                "            function confirmarecetano(msg) { }" & vbCrLf &
+                "            function confirmarecetano(msg) { mensajeerror(msg.responseText); }" & vbCrLf &
                 "            /*EJECUCION DEL EVENTO CLICK DE LOS PACIENTES QUE ESTAN EN ESPERA PERO QUE EL DOCTOR NO LO REGISTRO EN SU TABLET*/" & vbCrLf &
                 "            $("".stylefacecompleto"").live(""click"", function () {" & vbCrLf &
                 "                var codigopaciente = $(this).attr('id');" & vbCrLf &
@@ -791,7 +791,7 @@ Namespace ASP
                 "                    $.ajax({" & vbCrLf &
                 "                        type: ""POST""," & vbCrLf &
                 "                        url: ""../WSPaciente.asmx/PacienteGuardar""," & vbCrLf &
-                "                        data: '{nombre: ""' + nombre.value + '"",apellido:""' + apellido.value + '"",estado:""' + estado + '"",direccion:""' + direccion.value + '"",telefono:""' + telefono.value + '"",edad:""' + edad.value + '"",fechanacimiento:""' + varfechanacimiento + '"",ocupacion:""' + ocupacion.value + '"",nacionalidad:""' + nacionalidad.value + '"",datosextras:""' + datosextras.value + '"",correo:""' + correo.value + '"",nhijos:""' + nhijos.value + '"",operaciones:""' + operaciones.value + '"",recomendado:""' + recomendado + '"",genero:""' + genero + '"",foto:""' + foto + '"",idempresa:""' + idempresa + '"",alergias:""' + alergias.value + '""}'," & vbCrLf &
+                "                        data: JSON.stringify({ nombre: nombre.value, apellido: apellido.value, estado: estado, direccion: direccion.value, telefono: telefono.value, edad: edad.value, fechanacimiento: varfechanacimiento, ocupacion: ocupacion.value, nacionalidad: nacionalidad.value, datosextras: datosextras.value, correo: correo.value, nhijos: nhijos.value, operaciones: operaciones.value, recomendado: recomendado, genero: genero, foto: foto, idempresa: idempresa, alergias: alergias.value })," & vbCrLf &
                 "                        contentType: ""application/json; charset=utf-8""," & vbCrLf &
                 "                        dataType: ""json""," & vbCrLf &
                 "                        success: function (msg) { /*GUARDAR PACIENTE*/" & vbCrLf &
@@ -858,16 +858,14 @@ Namespace ASP
                 "                });" & vbCrLf &
                 "            }" & vbCrLf &
                 "            function guardarno(msg) {" & vbCrLf &
-                "                $.each(msg.d, function () {" & vbCrLf &
-                "                    mensajeerror(msg.responseText);" & vbCrLf &
-                "                });" & vbCrLf &
+                "                mensajeerror(msg.responseText);" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
                 "            $(function () {" & vbCrLf &
                 "                $(""#txtocupacion"").autocomplete({" & vbCrLf &
                 "                    source: function (request, response) {" & vbCrLf &
                 "                        $.ajax({" & vbCrLf &
                 "                            url: ""../WSPuesto.asmx/ProfesionDatosFiltrado""," & vbCrLf &
-                "                            data: ""{ 'nombre': '"" + request.term + ""'}""," & vbCrLf &
+                "                            data: JSON.stringify({ nombre: request.term })," & vbCrLf &
                 "                            dataType: ""json""," & vbCrLf &
                 "                            type: ""POST""," & vbCrLf &
                 "                            contentType: ""application/json; charset=utf-8""," & vbCrLf &
@@ -894,7 +892,7 @@ Namespace ASP
                 "                    source: function (request, response) {" & vbCrLf &
                 "                        $.ajax({" & vbCrLf &
                 "                            url: ""../WSPaciente.asmx/PacienteBuscarAutocomplete""," & vbCrLf &
-                "                            data: ""{ 'busquedapaciente': '"" + request.term + ""','tipoBusqueda':'"" + determinaTipoBusqueda() + ""' }""," & vbCrLf &
+                "                            data: JSON.stringify({ busquedapaciente: request.term, tipoBusqueda: determinaTipoBusqueda() })," & vbCrLf &
                 "                            dataType: ""json""," & vbCrLf &
                 "                            type: ""POST""," & vbCrLf &
                 "                            contentType: ""application/json; charset=utf-8""," & vbCrLf &
@@ -969,7 +967,7 @@ Namespace ASP
                 "                    $.ajax({" & vbCrLf &
                 "                        type: ""POST""," & vbCrLf &
                 "                        url: ""../WSPaciente.asmx/PacienteActualizar""," & vbCrLf &
-                "                        data: '{idpaciente:""' + codigopaciente + '"",nombre: ""' + nombre + '"",apellido:""' + apellido + '"",estado:""' + estado + '"",direccion:""' + direccion + '"",telefono:""' + telefono + '"",edad:""' + edad + '"",fechanacimiento:""' + fechanacimiento + '"",ocupacion:""' + ocupacion + '"",nacionalidad:""' + nacionalidad.value + '"",datosextras:""' + datosextras + '"",correo:""' + correo + '"",nhijos:""' + nhijos + '"",operaciones:""' + operaciones + '"",recomendado:""' + recomendado + '"",genero:""' + genero + '"",foto:""' + foto + '"",idempresa:""' + idempresa + '""}'," & vbCrLf &
+                "                        data: JSON.stringify({ idpaciente: codigopaciente, nombre: nombre, apellido: apellido, estado: estado, direccion: direccion, telefono: telefono, edad: edad, fechanacimiento: fechanacimiento, ocupacion: ocupacion, nacionalidad: nacionalidad.value, datosextras: datosextras, correo: correo, nhijos: nhijos, operaciones: operaciones, recomendado: recomendado, genero: genero, foto: foto, idempresa: idempresa })," & vbCrLf &
                 "                        contentType: ""application/json; charset=utf-8""," & vbCrLf &
                 "                        dataType: ""json""," & vbCrLf &
                 "                        success: actualizasi," & vbCrLf &
@@ -991,9 +989,7 @@ Namespace ASP
                 "                });" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
                 "            function actualizano(msg) {" & vbCrLf &
-                "                $.each(msg.d, function () {" & vbCrLf &
-                "                    mensajeerror(msg.responseText);" & vbCrLf &
-                "                });" & vbCrLf &
+                "                mensajeerror(msg.responseText);" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
                 "            //BOTON ELIMINAR LA EMPRESA SELECCIONADA" & vbCrLf &
                 "            $('#btneliminar').click(function () {" & vbCrLf &
@@ -1028,10 +1024,8 @@ Namespace ASP
                 "                }" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
                 "            function eliminano(msg) {" & vbCrLf &
-                "                $.each(msg.d, function () {" & vbCrLf &
-                "                    //Sexy.error(""<h1>Control Medico Web</h1><p>"" + msg.responseText + ""</p>"");" & vbCrLf &
-                "                    mensajeerror(msg.responseText);" & vbCrLf &
-                "                });" & vbCrLf &
+                "                //Sexy.error(""<h1>Control Medico Web</h1><p>"" + msg.responseText + ""</p>"");" & vbCrLf &
+                "                mensajeerror(msg.responseText);" & vbCrLf &
                 "            }" & vbCrLf & vbCrLf &
                 "            //BOTON CANCELAR OPERACION ACTUALIZAR O ELIMINAR" & vbCrLf &
                 "            $('#btncancelar').click(function () {" & vbCrLf &
@@ -1081,7 +1075,7 @@ Namespace ASP
                 "                document.getElementById('divbusqueda').style.display = 'none';" & vbCrLf &
                 "                document.getElementById('divdespachocompleto').style.display = 'none';" & vbCrLf &
                 "                document.getElementById('idpacienteactivo').value = '';" & vbCrLf &
-                "                document.getElementById('pacienteactivo').value = '';" & vbCrLf & vbCrLf &
+                "                document.getElementById('pacienteactivo').innerHTML = '';" & vbCrLf & vbCrLf &
                 "                despacharpacientes();" & vbCrLf &
                 "            });" & vbCrLf & vbCrLf &
                 "            $('#mostrardespachocompleto').click(function () {" & vbCrLf &
@@ -1221,7 +1215,7 @@ Namespace ASP
                 "                    }" & vbCrLf & vbCrLf &
                 "                }," & vbCrLf &
                 "                error: function (msg) {" & vbCrLf &
-                "                    mensajeerror(msg.d);" & vbCrLf &
+                "                    mensajeerror(msg.responseText);" & vbCrLf &
                 "                }" & vbCrLf &
                 "            });" & vbCrLf &
                 "            }" & vbCrLf &
@@ -1256,7 +1250,7 @@ Namespace ASP
                 "            source: function (request, response) {" & vbCrLf &
                 "                $.ajax({" & vbCrLf &
                 "                    url: ""../WSConsultamedica.asmx/ConsultaTratamiento""," & vbCrLf &
-                "                    data: ""{ 'busqueda': '"" + request.term + ""','opcion': 1 }""," & vbCrLf &
+                "                    data: JSON.stringify({ busqueda: request.term, opcion: 1 })," & vbCrLf &
                 "                    dataType: ""json""," & vbCrLf &
                 "                    type: ""POST""," & vbCrLf &
                 "                    contentType: ""application/json; charset=utf-8""," & vbCrLf &
@@ -1281,7 +1275,7 @@ Namespace ASP
                 "            source: function (request, response) {" & vbCrLf &
                 "                $.ajax({" & vbCrLf &
                 "                    url: ""../WSConsultamedica.asmx/ConsultaTratamiento""," & vbCrLf &
-                "                    data: ""{ 'busqueda': '"" + request.term + ""','opcion': 2 }""," & vbCrLf &
+                "                    data: JSON.stringify({ busqueda: request.term, opcion: 2 })," & vbCrLf &
                 "                    dataType: ""json""," & vbCrLf &
                 "                    type: ""POST""," & vbCrLf &
                 "                    contentType: ""application/json; charset=utf-8""," & vbCrLf &
@@ -1308,7 +1302,7 @@ Namespace ASP
                 "            source: function (request, response) {" & vbCrLf &
                 "                $.ajax({" & vbCrLf &
                 "                    url: ""../WSConsultamedica.asmx/ConsultaSintoma""," & vbCrLf &
-                "                    data: ""{ 'busqueda': '"" + request.term + ""'}""," & vbCrLf &
+                "                    data: JSON.stringify({ busqueda: request.term })," & vbCrLf &
                 "                    dataType: ""json""," & vbCrLf &
                 "                    type: ""POST""," & vbCrLf &
                 "                    contentType: ""application/json; charset=utf-8""," & vbCrLf &
