@@ -92,17 +92,15 @@ Public Class ConsultaTests
 
     ''' <summary>
     ''' "Despachar" through the page's script in Chromium: a quantity above stock is refused before
-    ''' anything is sent; 6 of ~50 and 9 of ~80, which a text comparison would refuse, are dispensed.
+    ''' anything is sent; 6 of ~50 and 9 of ~80, which a text comparison would refuse, are dispensed,
+    ''' once a try that fails on the server has shown its error and left stock untouched.
     ''' </summary>
     <Fact>
     Public Sub Despachar_EnLaPagina_CantidadesEnExistenciaPasanYLaQueLaSuperaNo()
         Dim id = PacienteConCita("Navegador")
         Recetar(id)
         Dim antes = Existencias()
-        Dim opciones As New Chrome.ChromeOptions() With {.BinaryLocation = "/usr/bin/chromium"}
-        opciones.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
-        Using navegador As New Chrome.ChromeDriver(Chrome.ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), opciones)
-            navegador.Manage().Timeouts().ImplicitWait = TimeSpan.FromSeconds(15)
+        Using navegador = sitio.Navegador()
             navegador.Navigate().GoToUrl(sitio.Url("/privado/paciente.aspx"))
             navegador.FindElement(By.Id("mostrardespacho")).Click()
             navegador.FindElement(By.XPath("//div[@id='" & id & "|" & Receta(id) & "']")).Click()
@@ -117,6 +115,11 @@ Public Class ConsultaTests
             Next
             cantidades(0).SendKeys("6")
             cantidades(1).SendKeys("9")
+            sitio.SinServicio("WSConsultamedica.asmx", Sub()
+                                                          navegador.FindElement(By.Id("btnguardarreceta")).Click()
+                                                          navegador.FindElement(By.CssSelector(".jGrowl-notification.error"))
+                                                      End Sub)
+            Assert.Equal(antes, Existencias())
             navegador.FindElement(By.Id("btnguardarreceta")).Click()
             navegador.SwitchTo().Frame(navegador.FindElement(By.ClassName("fancybox-iframe")))
             Assert.Contains("Despacho de la receta", navegador.FindElement(By.TagName("h2")).Text)

@@ -75,6 +75,56 @@ Public Class PacienteTests
                      {paciente("nombre"), paciente("direccion"), paciente("fechanacimiento"), paciente("alergias")})
     End Sub
 
+    ''' <summary>
+    ''' The patient form through the page's own script in Chromium: a save that fails on the server
+    ''' shows the error; an address with a double quote and a backslash is saved and updated as typed,
+    ''' the patient found again by a surname with an apostrophe; a confirmed deletion says so.
+    ''' </summary>
+    <Fact>
+    Public Sub Formulario_EnLaPagina_GuardaActualizaYEliminaLoEscrito()
+        Using navegador = sitio.Navegador()
+            Dim espera As New Support.UI.WebDriverWait(navegador, TimeSpan.FromSeconds(15))
+            espera.IgnoreExceptionTypes(GetType(ElementClickInterceptedException), GetType(ElementNotInteractableException))
+            Dim pulsar = Sub(ByVal por As By) espera.Until(Function(d)
+                                                               d.FindElement(por).Click()
+                                                               Return True
+                                                           End Function)
+            navegador.Navigate().GoToUrl(sitio.Url("/privado/paciente.aspx"))
+            espera.Until(Function(d) d.FindElement(By.Id("txtfechanacimiento")).GetAttribute("value") <> "")
+            navegador.FindElement(By.Id("txtnombre")).SendKeys("Clarisa")
+            navegador.FindElement(By.Id("txtapellido")).SendKeys("D'Angelo")
+            navegador.FindElement(By.Id("txtedad")).SendKeys("30")
+            navegador.FindElement(By.Id("txtdireccion")).SendKeys("Calle ""5"" \ zona 1")
+            sitio.SinServicio("WSPaciente.asmx", Sub()
+                                                     pulsar(By.Id("btnguardar"))
+                                                     navegador.FindElement(By.CssSelector(".jGrowl-notification.error"))
+                                                 End Sub)
+            pulsar(By.Id("btnguardar"))
+            navegador.FindElement(By.XPath("//button[text()='Cancelar']"))
+            Dim id = navegador.FindElement(By.Id("hidpaciente")).GetAttribute("value")
+            Assert.Equal("Calle ""5"" \ zona 1", Buscar(id)(0)("direccion"))
+            pulsar(By.XPath("//button[text()='Cancelar']"))
+            navegador.FindElement(By.ClassName("fancybox-close"))
+            navegador.FindElement(By.TagName("body")).SendKeys(Keys.Escape)
+            pulsar(By.Id("optApellido"))
+            navegador.FindElement(By.Id("txtbusqueda")).SendKeys("D'Ang")
+            pulsar(By.XPath("//ul[contains(@class,'ui-autocomplete')]//*[text()=""CLARISA D'ANGELO""]"))
+            pulsar(By.Id("btnbuscar"))
+            Dim direccion = navegador.FindElement(By.Id("txtdireccion"))
+            espera.Until(Function(d) direccion.GetAttribute("value") <> "")
+            direccion.Clear()
+            direccion.SendKeys("Avenida ""B"" \ 7")
+            pulsar(By.Id("btnactualizar"))
+            navegador.FindElement(By.XPath("//*[text()='Paciente actualizado correctamente']"))
+            Assert.Equal("Avenida ""B"" \ 7", Buscar(id)(0)("direccion"))
+            pulsar(By.Id("btnbuscar"))
+            pulsar(By.Id("btneliminar"))
+            pulsar(By.XPath("//button[text()='Ok']"))
+            navegador.FindElement(By.XPath("//*[text()='Dato eliminado correctamente']"))
+            Assert.Empty(Buscar(id))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Eliminar_BorraAlPacienteConSusCitas()
         Dim id = Guardar(sitio, "Tomas", "Eliminado")("idpaciente")

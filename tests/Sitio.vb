@@ -58,6 +58,26 @@ Public Class Sitio
         End Try
     End Function
 
+    ''' <summary>Headless Chromium through ChromeDriver, to drive the page's own script.</summary>
+    Public Function Navegador() As Chrome.ChromeDriver
+        Dim opciones As New Chrome.ChromeOptions() With {.BinaryLocation = "/usr/bin/chromium"}
+        opciones.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
+        Dim driver As New Chrome.ChromeDriver(Chrome.ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), opciones)
+        driver.Manage().Timeouts().ImplicitWait = TimeSpan.FromSeconds(15)
+        Return driver
+    End Function
+
+    ''' <summary>Runs accion while a service's file is missing from the served copy, so that its calls fail on the server.</summary>
+    Public Sub SinServicio(ByVal servicio As String, ByVal accion As Action)
+        Dim ruta = IO.Path.Combine(copia, servicio)
+        IO.File.Move(ruta, ruta & ".fuera")
+        Try
+            accion()
+        Finally
+            IO.File.Move(ruta & ".fuera", ruta)
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("kill", "-TERM " & servidor.Id).WaitForExit()
         servidor.WaitForExit(20000)
