@@ -1,4 +1,4 @@
-''' <summary>Consultations (J10, J13, J14) through WSConsultamedica as the site serves it.</summary>
+''' <summary>Consultations through WSConsultamedica as the site serves it.</summary>
 <Collection("Sitio")>
 Public Class ConsultaTests
     Private ReadOnly sitio As Sitio

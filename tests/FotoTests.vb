@@ -1,4 +1,4 @@
-''' <summary>The patient photo (J12): the webcam's upload to subirfoto.aspx, then the actualizarfoto page method.</summary>
+''' <summary>The patient photo: the webcam's upload to subirfoto.aspx, then the actualizarfoto page method.</summary>
 <Collection("Sitio")>
 Public Class FotoTests
     Private ReadOnly sitio As Sitio

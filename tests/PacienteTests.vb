@@ -1,4 +1,4 @@
-''' <summary>The patient register (J2-J9, J11) through WSPuesto and WSPaciente as the site serves them.</summary>
+''' <summary>The patient register through WSPuesto and WSPaciente as the site serves them.</summary>
 <Collection("Sitio")>
 Public Class PacienteTests
     Private ReadOnly sitio As Sitio
